@@ -37,10 +37,10 @@ Public Class Form1
 
                         If Files.Length > 0 Then
                             For j = 0 To Files.Length - 1
-                                ' Only the file name after the last backslash is kept. For
-                                ' "C:\roms\a.smc", LastIndexOf is 7 and Substring(8, 13 - 1 - 7)
-                                ' gives "a.smc".
-                                Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf("\") + 1, Files(j).Length - 1 - Files(j).LastIndexOf("\")))
+                                ' Only the file name after the last Path.DirectorySeparatorChar
+                                ' is kept. For "C:\roms\a.smc" on Windows, LastIndexOf is 7 and
+                                ' Substring(8, 13 - 1 - 7) gives "a.smc".
+                                Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf(Path.DirectorySeparatorChar) + 1, Files(j).Length - 1 - Files(j).LastIndexOf(Path.DirectorySeparatorChar)))
                             Next
                         End If
                     Next
@@ -49,7 +49,7 @@ Public Class Form1
 
                     If Files.Length > 0 Then
                         For j = 0 To Files.Length - 1
-                            Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf("\") + 1, Files(j).Length - 1 - Files(j).LastIndexOf("\")))
+                            Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf(Path.DirectorySeparatorChar) + 1, Files(j).Length - 1 - Files(j).LastIndexOf(Path.DirectorySeparatorChar)))
                         Next
                     End If
                 End If
@@ -181,7 +181,7 @@ Public Class Form1
 
                         If Files.Length > 0 Then
                             For j = 0 To Files.Length - 1
-                                Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf("\") + 1, Files(j).Length - 1 - Files(j).LastIndexOf("\")))
+                                Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf(Path.DirectorySeparatorChar) + 1, Files(j).Length - 1 - Files(j).LastIndexOf(Path.DirectorySeparatorChar)))
                             Next
                         End If
                     Next
@@ -190,7 +190,7 @@ Public Class Form1
 
                     If Files.Length > 0 Then
                         For j = 0 To Files.Length - 1
-                            Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf("\") + 1, Files(j).Length - 1 - Files(j).LastIndexOf("\")))
+                            Me.lstRoms.Items.Add(Files(j).Substring(Files(j).LastIndexOf(Path.DirectorySeparatorChar) + 1, Files(j).Length - 1 - Files(j).LastIndexOf(Path.DirectorySeparatorChar)))
                         Next
                     End If
                 End If
