@@ -38,12 +38,6 @@ Public Class Form1Tests
         End Using
     End Sub
 
-    Private Sub ListRoms()
-        form.txtROMFolder.Text = romFolder
-        CloseDialogsDuring(AddressOf form.btnBrowse.PerformClick)
-        closedDialogs.Clear()
-    End Sub
-
     Private Function Injector(ByVal fileName As String) As String
         Return File.ReadAllText(Path.Combine(Application.StartupPath, "injectors", fileName))
     End Function
@@ -104,7 +98,9 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ProceedWithTheCmdDrivenInjectorMakesEachDolFromItsExtensionsImage()
-        ListRoms()
+        form.txtROMFolder.Text = romFolder
+        CloseDialogsDuring(AddressOf form.btnBrowse.PerformClick)
+        closedDialogs.Clear()
         CloseDialogsDuring(AddressOf form.btnProceed.PerformClick)
 
         Assert.Equal({"Application message"}, closedDialogs)
