@@ -165,8 +165,8 @@ Public Class Form1
             cbInjector.SelectedIndex = cbROMType.SelectedIndex
         End If
 
-        ' Here only a non-empty folder text is required, not that the folder exists.
-        If Me.txtROMFolder.Text <> "" Then
+        ' As in btnBrowse_Click, the list is reloaded only when the folder exists.
+        If Directory.Exists(Me.txtROMFolder.Text) Then
             If Me.cbROMType.SelectedIndex <> -1 Then
 
                 Me.lstRoms.Items.Clear()
@@ -223,6 +223,7 @@ Public Class Form1
         Dim ProcessID As Integer
         Dim bRenameDOL As Boolean = False
         Dim strError As String = ""
+        Dim bDOLCreado As Boolean
 
         ' The loop runs on the UI thread. Hiding the button prevents a second run, and Refresh
         ' repaints the progress bar.
@@ -240,6 +241,7 @@ Public Class Form1
         End If
 
         For i = 0 To Me.lstRoms.Items.Count - 1
+            bDOLCreado = False
             ' Type 1 injectors are driven through cmd with piped input and a fixed wait. Any other
             ' type is launched directly and waited on.
             If intInjectionType = 1 Then
@@ -283,8 +285,8 @@ Public Class Form1
                     ' moved. If it is too short, the move finds no file and strError is set.
                     System.Threading.Thread.Sleep(intDelay) ' wait for DOL maker finishes and process not hangs !!
 
-                    ' Clear if previous DOL file exists
-                    If File.Exists(txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1) + "dol") Then
+                    ' Clear if previous DOL file exists and the injector's new one is there to replace it
+                    If File.Exists(Application.StartupPath + "\injectors\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1).Replace(" ", "_") + "dol") And File.Exists(txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1) + "dol") Then
                         File.Delete(txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1) + "dol")
                     End If
 
@@ -293,6 +295,7 @@ Public Class Form1
                     ' there is deleted, because File.Move fails when the destination exists.
                     Try
                         File.Move(Application.StartupPath + "\injectors\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1).Replace(" ", "_") + "dol", txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1) + "dol")
+                        bDOLCreado = True
                     Catch ex As Exception
                         ' Only the last message is kept. Any non-empty value produces the generic
                         ' failure box.
@@ -306,17 +309,19 @@ Public Class Form1
                 myError.Close()
                 procByBatShell.Close()
             Else
-                ' Shell runs hidden and waits up to 100000 ms (100 s). The output name keeps its
-                ' spaces here, and no error reaches strError.
+                ' Shell runs hidden and waits up to 100000 ms (100 s); it returns 0 only when the
+                ' injector has finished. The output name keeps its spaces here, and no error reaches
+                ' strError.
                 ProcessID = Shell("""" + Application.StartupPath + "\injectors\" + cbInjector.SelectedItem + """ """ + txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString + """ """ + txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1) + "dol" + """", AppWinStyle.Hide, True, 100000)
+                bDOLCreado = (ProcessID = 0) And File.Exists(txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString.Substring(0, Me.lstRoms.Items(i).ToString.LastIndexOf(".") + 1) + "dol")
             End If
 
 
             prgProgress.Increment(1)
             prgProgress.Refresh()
 
-            If chkDelete.Checked Then
-                ' Deletion depends only on the checkbox, not on strError or on the DOL existing.
+            If chkDelete.Checked And bDOLCreado Then
+                ' A ROM is deleted only when its DOL was made in this run.
                 File.Delete(txtROMFolder.Text + "\" + Me.lstRoms.Items(i).ToString)
             End If
 
@@ -328,7 +333,7 @@ Public Class Form1
         Else
             MessageBox.Show("DOL creation complete !!", "Application message", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        ' The list is cleared because its files were deleted.
+        ' The list is cleared because its files were deleted, all but those whose DOL was not made.
         If chkDelete.Checked Then Me.lstRoms.Items.Clear()
     End Sub
 

@@ -119,6 +119,16 @@ Public Class Form1Tests
         Assert.Equal(Injector("nes.bin") & "ROM c", File.ReadAllText(Path.Combine(romFolder, "c.dol")))
         Assert.False(File.Exists(Path.Combine(romFolder, "c.nes")))
         Assert.Empty(form.lstRoms.Items)
+
+        ' With no wait, the cmd-driven injector has made no DOL when its output is moved: the ROMs stay.
+        closedDialogs.Clear()
+        form.cbROMType.SelectedIndex = 0
+        intDelay = 0
+        CloseDialogsDuring(AddressOf form.btnProceed.PerformClick)
+
+        Assert.Equal({"Application error"}, closedDialogs)
+        Assert.True(File.Exists(Path.Combine(romFolder, "a.smc")))
+        Assert.True(File.Exists(Path.Combine(romFolder, "my game.sfc")))
     End Sub
 
 End Class
