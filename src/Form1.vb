@@ -72,15 +72,15 @@ Public Class Form1
     ''' </summary>
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If File.Exists(strRutaConfigXML) Then
-            Dim fRomIDs As New System.IO.FileInfo(strRutaConfigXML)
-            Dim fRomIDsini As New INIFileReader(fRomIDs.FullName)
+            Dim fConfigXML As New System.IO.FileInfo(strRutaConfigXML)
+            Dim fConfigXMLini As New IniFileReader(fConfigXML.FullName)
 
-            If fRomIDs.Exists Then
-                fRomIDsini.SetIniValue("rompath", "path", strRutaROMs)
+            If fConfigXML.Exists Then
+                fConfigXMLini.SetIniValue("rompath", "path", strRutaROMs)
 
-                fRomIDsini.OutputFilename = fRomIDs.FullName
-                If fRomIDsini.OutputFilename <> Nothing Then
-                    fRomIDsini.Save()
+                fConfigXMLini.OutputFilename = fConfigXML.FullName
+                If fConfigXMLini.OutputFilename <> Nothing Then
+                    fConfigXMLini.Save()
                 End If
             End If
         End If
@@ -97,16 +97,16 @@ Public Class Form1
         If System.IO.File.Exists(Application.StartupPath + "\GCDOLconfig.xml") Then
             strRutaConfigXML = Application.StartupPath + "\GCDOLconfig.xml"
             strRutaInicioApp = Application.StartupPath
-            Dim fRomIDs As New System.IO.FileInfo(strRutaConfigXML)
-            Dim fRomIDsini As New INIFileReader(fRomIDs.FullName, True)
+            Dim fConfigXML As New System.IO.FileInfo(strRutaConfigXML)
+            Dim fConfigXMLini As New IniFileReader(fConfigXML.FullName, True)
 
-            If fRomIDs.Exists Then
-                strRutaROMs = fRomIDsini.GetIniValue("rompath", "path")
+            If fConfigXML.Exists Then
+                strRutaROMs = fConfigXMLini.GetIniValue("rompath", "path")
                 ' This value is used as the Sleep time in milliseconds for type 1 injectors.
-                intDelay = fRomIDsini.GetIniValue("delay", "delay")
+                intDelay = fConfigXMLini.GetIniValue("delay", "delay")
 
-                datosTiposROM = fRomIDsini.AllValuesInSection("romtypes")
-                datosKeysInyectores = fRomIDsini.AllKeysInSection("injectors")
+                datosTiposROM = fConfigXMLini.AllValuesInSection("romtypes")
+                datosKeysInyectores = fConfigXMLini.AllKeysInSection("injectors")
 
                 ' ROM types and injectors pair by position. Each combo's SelectedIndex indexes the
                 ' other and TiposInyectores, so the counts must match and be non-zero.
@@ -120,10 +120,10 @@ Public Class Form1
                     ReDim TiposInyectores(datosKeysInyectores.Count - 1, 1)
 
                     nItem = 0
-                    datosValuesInyectores = fRomIDsini.AllValuesInSection("injectors")
+                    datosValuesInyectores = fConfigXMLini.AllValuesInSection("injectors")
 
                     For Each ROMtype In datosKeysInyectores
-                        datosROMtypeCollection = fRomIDsini.GetIniValue("injectors", CStr(ROMtype))
+                        datosROMtypeCollection = fConfigXMLini.GetIniValue("injectors", CStr(ROMtype))
                         ' A missing injector ends the application, since every ROM type needs its
                         ' injector.
                         If System.IO.File.Exists(Application.StartupPath + "\injectors\" + datosROMtypeCollection) Then
@@ -132,9 +132,9 @@ Public Class Form1
                             MessageBox.Show("Some injectors/DOL creators doesn't exist! Verify 'injectors' folder or GCDOLconfig.xml file.", "Application error!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End
                         End If
-                        TiposInyectores(nItem, 0) = fRomIDsini.GetCustomIniAttribute("injectors", CStr(ROMtype), "injectionType")
-                        If fRomIDsini.GetCustomIniAttribute("injectors", CStr(ROMtype), "renamebin") = "1" Then
-                            TiposInyectores(nItem, 1) = fRomIDsini.GetCustomIniAttribute("injectors", CStr(ROMtype), "targetbin")
+                        TiposInyectores(nItem, 0) = fConfigXMLini.GetCustomIniAttribute("injectors", CStr(ROMtype), "injectionType")
+                        If fConfigXMLini.GetCustomIniAttribute("injectors", CStr(ROMtype), "renamebin") = "1" Then
+                            TiposInyectores(nItem, 1) = fConfigXMLini.GetCustomIniAttribute("injectors", CStr(ROMtype), "targetbin")
                         End If
                         nItem = nItem + 1
                     Next
