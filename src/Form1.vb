@@ -89,7 +89,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ROMtype As Object
         Dim nItem As Byte
-        Dim datosROMtypeCollection As String
+        Dim strInjector As String
 
         ' While this is True, setting the initial selections does not make the two combos
         ' overwrite each other's index.
@@ -123,11 +123,11 @@ Public Class Form1
                     datosValuesInyectores = fConfigXMLini.AllValuesInSection("injectors")
 
                     For Each ROMtype In datosKeysInyectores
-                        datosROMtypeCollection = fConfigXMLini.GetIniValue("injectors", CStr(ROMtype))
+                        strInjector = fConfigXMLini.GetIniValue("injectors", CStr(ROMtype))
                         ' A missing injector ends the application, since every ROM type needs its
                         ' injector.
-                        If System.IO.File.Exists(Application.StartupPath + "\injectors\" + datosROMtypeCollection) Then
-                            Me.cbInjector.Items.Add(datosROMtypeCollection)
+                        If System.IO.File.Exists(Application.StartupPath + "\injectors\" + strInjector) Then
+                            Me.cbInjector.Items.Add(strInjector)
                         Else
                             MessageBox.Show("Some injectors/DOL creators doesn't exist! Verify 'injectors' folder or GCDOLconfig.xml file.", "Application error!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End
